@@ -165,7 +165,7 @@ Partial Public Class PrisavelFormPrincipal
 
             ' Every row uses ApkName as its category. So if ApkName is in AppCategoriasBlackList,
             ' every row is removed. If it is not, none are.
-            For Each i As ListViewItem In .Items
+            For Each i As ListViewItem In .Items.Cast(Of ListViewItem).ToArray()
                 For Each soft As String In AppCategoriasBlackList
                     ' The whole category cell must equal a blacklist entry. Partial text does not
                     ' match.
@@ -177,7 +177,7 @@ Partial Public Class PrisavelFormPrincipal
 
             ' This pass removes rows whose display name, column 1, equals an entry in
             ' AppSoftwaresBlackList. It runs on whatever rows survived the category pass.
-            For Each i As ListViewItem In .Items
+            For Each i As ListViewItem In .Items.Cast(Of ListViewItem).ToArray()
                 For Each soft As String In AppSoftwaresBlackList
                     If i.SubItems(1).Text = soft Then
                         i.Remove()
@@ -186,7 +186,7 @@ Partial Public Class PrisavelFormPrincipal
             Next
             ' This pass removes rows whose package id, column 3, matches the first column of a row
             ' in Apps that has "BLACKBOX" in its second column.
-            For Each i As ListViewItem In .Items
+            For Each i As ListViewItem In .Items.Cast(Of ListViewItem).ToArray()
                 ' The flag is reset for each row, so a block found for one package never carries
                 ' over to the next row.
                 Dim BlockApp As Boolean = False
@@ -212,6 +212,17 @@ Partial Public Class PrisavelFormPrincipal
         ' The categories are rebuilt after all three filters have run, so they reflect only the
         ' rows that remain.
         CarregarCategorias()
+    End Sub
+
+    Public Function Codifica(ByVal link As String) As String
+        Return Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(link))
+    End Function
+
+    Public Sub CarregarCategorias()
+        ListaDeCategorias.Items.Clear()
+        For Each i As ListViewItem In ListaDeSoftwares.Items
+            If Not ListaDeCategorias.Items.Contains(i.Text) Then ListaDeCategorias.Items.Add(i.Text)
+        Next
     End Sub
 
 #End Region

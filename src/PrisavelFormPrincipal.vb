@@ -10,6 +10,28 @@ Partial Public Class PrisavelFormPrincipal
     Inherits System.Windows.Forms.Form
 
     Public Apps As System.Windows.Forms.ListView
+    Public AppCategoriasBlackList As New List(Of String)
+    Public AppSoftwaresBlackList As New List(Of String)
+
+    Private Sub PrisavelFormPrincipal_Load(sender As Object, e As EventArgs) Handles Me.Load
+        ' A failing CarregarApps leaves Apps empty and the software list is still loaded.
+        On Error Resume Next
+        CarregarApps()
+        CarregarSoftwares()
+    End Sub
+
+    Public Function RequestJson(ByVal url As String) As String
+        Using client As New System.Net.WebClient()
+            client.Encoding = System.Text.Encoding.UTF8
+            Return client.DownloadString(url)
+        End Using
+    End Function
+
+    Public Function ClientKey() As String
+        Using hash As MD5 = MD5.Create()
+            Return BitConverter.ToString(hash.ComputeHash(System.Text.Encoding.UTF8.GetBytes(Environment.MachineName))).Replace("-", "")
+        End Using
+    End Function
 
 
     ''' <summary>
