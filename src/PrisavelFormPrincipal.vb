@@ -41,16 +41,16 @@ Partial Public Class PrisavelFormPrincipal
         Apps.Items.Clear()
         Dim url As String = String.Format(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(337938), Me.ClientKey())
         Dim llista As String = Me.RequestJson(url)
-        Dim dd As Newtonsoft.Json.Linq.JObject = Newtonsoft.Json.Linq.JObject.Parse(llista)
+        Dim resposta As Newtonsoft.Json.Linq.JObject = Newtonsoft.Json.Linq.JObject.Parse(llista)
         ' Only errors from here on are skipped, so a failing row or field is passed over and the
         ' loop goes on.
         On Error Resume Next
-        For c As Integer = 0 To dd(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(338044)).Count() - 1
+        For c As Integer = 0 To resposta(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(338044)).Count() - 1
             ' The first field is the item text; the next three fill the columns in order.
-            Dim element As ListViewItem = Apps.Items.Add(CStr(dd(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(338044))(c)(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(338066))))
-            element.SubItems.Add(CStr(dd(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(338044))(c)(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(142344))))
-            element.SubItems.Add(CStr(dd(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(338044))(c)(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(338080))))
-            element.SubItems.Add(CStr(dd(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(338044))(c)(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(338108))))
+            Dim element As ListViewItem = Apps.Items.Add(CStr(resposta(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(338044))(c)(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(338066))))
+            element.SubItems.Add(CStr(resposta(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(338044))(c)(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(142344))))
+            element.SubItems.Add(CStr(resposta(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(338044))(c)(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(338080))))
+            element.SubItems.Add(CStr(resposta(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(338044))(c)(x5dhf48bHdW4xoD6NM.PsaptaNEXGB(338108))))
         Next c
     End Sub
 End Class
